@@ -1,6 +1,7 @@
 #!/usr/bin/env bash
 # ./run.sh start [会社CD] [Sort]  builds, starts the SQL Server stand-in with the sample data and shows the example
-# ./run.sh test                   builds, starts Xvfb when DISPLAY is unset and the stand-in, and runs the tests
+# ./run.sh test                   builds, starts the stand-in and, when DISPLAY is unset, Xvfb with a window
+#                                 manager (the dialog must become active for keys), and runs the tests
 set -eu
 cd "$(dirname "$0")"
 port=${STANDIN_PORT:-14330}
@@ -15,6 +16,8 @@ if [ "${1:-start}" = test ]; then
   if [ -z "${DISPLAY:-}" ]; then
     Xvfb :97 -screen 0 1280x800x24 & pids+=($!)
     export DISPLAY=:97
+    until xdotool getdisplaygeometry >/dev/null 2>&1; do sleep 0.2; done
+    openbox 2>/dev/null & pids+=($!)
   fi
   dotnet test -nologo tests/PelnotraDialog.Tests.vbproj
 else
