@@ -14,7 +14,8 @@ Public Class DialogTests
         dlg.会社CD = company
         dlg.Sort = sort
         dlg.AppTitle = "テスト"
-        Dim done = 0
+        Dim done = -1                                   'steps taken; -1 until the dialog is shown
+        AddHandler dlg.Shown, Sub() done = 0
         Dim timer As New Timer With {.Interval = 200, .Enabled = True}
         AddHandler dlg.FormClosing, Sub() closedByUser = timer.Enabled
         AddHandler timer.Tick, Sub()
@@ -22,12 +23,14 @@ Public Class DialogTests
                                    If box IsNot Nothing Then
                                        boxes.Add(box.Text)
                                        box.Close()
-                                   ElseIf Form.ActiveForm Is dlg AndAlso done < steps.Length Then
-                                       done += 1
-                                       steps(done - 1)(dlg)
-                                   ElseIf Form.ActiveForm Is dlg Then
-                                       timer.Stop()
-                                       dlg.Close()
+                                   ElseIf Form.ActiveForm Is dlg AndAlso done >= 0 Then
+                                       If done < steps.Length Then
+                                           done += 1
+                                           steps(done - 1)(dlg)
+                                       Else
+                                           timer.Stop()
+                                           dlg.Close()
+                                       End If
                                    End If
                                End Sub
         dlg.ShowDialog()
