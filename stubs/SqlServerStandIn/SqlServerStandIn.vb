@@ -67,8 +67,6 @@ Module SqlServerStandIn
                             k += 1
                         Loop
                         Run(w, sql, ps, &HFE)
-                    Case &H6                                            'attention
-                        Done(w, &HFD, &H20, 0)
                 End Select
                 Send(s, o.ToArray())
                 msg = ReadMessage(input, type)
