@@ -21,9 +21,7 @@ Module SqlServerStandIn
         listener.Start()
         Do
             Dim client = listener.AcceptTcpClient()
-            Dim t As New Threading.Thread(Sub() Serve(client))
-            t.IsBackground = True
-            t.Start()
+            Call New Threading.Thread(Sub() Serve(client)).Start()
         Loop
     End Sub
 
@@ -84,9 +82,10 @@ Module SqlServerStandIn
                 Using cmd As New SqliteCommand(Text.RegularExpressions.Regex.Replace(sql, "\bISNULL\s*\(", "IFNULL(", Text.RegularExpressions.RegexOptions.IgnoreCase), Db)
                     cmd.Parameters.AddRange(ps.ToArray())
                     Using rd = cmd.ExecuteReader()
-                        If rd.FieldCount = 0 Then count = rd.RecordsAffected
                         Dim types(rd.FieldCount - 1) As Byte
-                        If rd.FieldCount > 0 Then
+                        If rd.FieldCount = 0 Then
+                            count = rd.RecordsAffected
+                        Else
                             w.Write(CByte(&H81))
                             w.Write(CUShort(rd.FieldCount))
                             For i = 0 To rd.FieldCount - 1
@@ -103,15 +102,15 @@ Module SqlServerStandIn
                                 BVarChar(w, rd.GetName(i))
                             Next
                             kept = w.BaseStream.Length
+                            Do While rd.Read()
+                                w.Write(CByte(&HD1))
+                                For i = 0 To rd.FieldCount - 1
+                                    WriteValue(w, types(i), rd.GetValue(i))
+                                Next
+                                count += 1
+                                kept = w.BaseStream.Length
+                            Loop
                         End If
-                        Do While rd.FieldCount > 0 AndAlso rd.Read()
-                            w.Write(CByte(&HD1))
-                            For i = 0 To rd.FieldCount - 1
-                                WriteValue(w, types(i), rd.GetValue(i))
-                            Next
-                            count += 1
-                            kept = w.BaseStream.Length
-                        Loop
                     End Using
                 End Using
                 Done(w, doneToken, &H10, count)
@@ -130,12 +129,11 @@ Module SqlServerStandIn
         End SyncLock
     End Sub
 
-    ' The TDS type of a column from its declared type: INTN, FLTN, MONEYN, else NVARCHAR.
+    ' The TDS type of a column from its declared type: INTN, MONEYN, else NVARCHAR.
     Private Function TdsType(ByVal declared As String) As Byte
         declared = declared.ToUpperInvariant()
         If declared.Contains("MONEY") Then Return &H6E
         If declared.Contains("INT") Then Return &H26
-        If declared.Contains("FLOAT") OrElse declared.Contains("REAL") OrElse declared.Contains("DOUBLE") Then Return &H6D
         Return &HE7
     End Function
 
@@ -154,10 +152,6 @@ Module SqlServerStandIn
             Dim i = Convert.ToInt32(value)
             w.Write(CByte(4))
             w.Write(i)
-        ElseIf type = &H6D Then
-            Dim d = Convert.ToDouble(value)
-            w.Write(CByte(8))
-            w.Write(d)
         Else
             Dim m = CLng(Convert.ToDecimal(value) * 10000)             'money: the high 4 bytes first
             w.Write(CByte(8))
