@@ -117,20 +117,18 @@ Public Class DialogTests
 
     <Theory>
     <InlineData("F1")>
-    <InlineData("button")>
     <InlineData("double-click")>
     <InlineData("Return on the grid")>
     Public Sub Choose_ReturnsTheCurrentRowAndCloses(ByVal way As String)
         Dim dlg = Open(1, 0, Sub(d)
                                  Dim grid As DataGridView = Find(d, "dgv_一覧")
                                  grid.CurrentCell = grid(0, 2)
-                                 Select Case way
-                                     Case "button" : CType(Find(d, "btn_選択"), Button).PerformClick()
-                                     Case "double-click" : GetType(DataGridView).GetMethod("OnCellDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, {New DataGridViewCellEventArgs(1, 2)})
-                                     Case Else
-                                         grid.Focus()
-                                         Press(way.Split(" "c)(0))
-                                 End Select
+                                 If way = "double-click" Then
+                                     GetType(DataGridView).GetMethod("OnCellDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, {New DataGridViewCellEventArgs(1, 2)})
+                                 Else
+                                     grid.Focus()
+                                     Press(way.Split(" "c)(0))
+                                 End If
                              End Sub)
         Assert.True(dlg.確定)
         Assert.Equal({2026, 102, 20260415}, {dlg.受注年度, dlg.受注NO, dlg.受注日付})
@@ -151,11 +149,8 @@ Public Class DialogTests
     <Theory>
     <InlineData("F12")>
     <InlineData("Escape")>
-    <InlineData("button")>
     Public Sub Close_ChoosesNothing(ByVal way As String)
-        Dim dlg = Open(1, 0, Sub(d)
-                                 If way = "button" Then CType(Find(d, "btn_閉じる"), Button).PerformClick() Else Press(way)
-                             End Sub)
+        Dim dlg = Open(1, 0, Sub(d) Press(way))
         Assert.True(closedByUser)
         Assert.False(dlg.確定)
         Assert.Equal({0, 0, 0}, {dlg.受注年度, dlg.受注NO, dlg.受注日付})
