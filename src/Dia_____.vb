@@ -173,14 +173,14 @@ Public Class Dia_受注検索
         End If
         dbCom.Parameters.Add(paramKAI)
 
-        'データリーダー取得
-        dbCon.Open()
-        dr = dbCom.ExecuteReader()
-
         '一覧設定
         Dim strSerchFile(5) As String   '   検索ファイル格納用配列
         Dim flgRet As Boolean = False
         Try
+            'データリーダー取得
+            dbCon.Open()
+            dr = dbCom.ExecuteReader()
+
             Do While dr.Read = True
                 strSerchFile(enum列.e年度) = dr.Item("受注年度").ToString
                 ' An 8-digit yyyyMMdd value is shown with slashes inserted between year, month and
@@ -199,7 +199,7 @@ Public Class Dia_受注検索
             MessageBox.Show(exp.Message, m_Local.strAppTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             dbCom.Dispose()
-            dr.Close()
+            If dr IsNot Nothing Then dr.Close()
 
             '明示的に開放が必要なものはこの中で行う
             '   SqlParameter
