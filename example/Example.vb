@@ -10,6 +10,7 @@ Module Example
         dlg.AppTitle = "受注検索の例"
         dlg.ShowDialog()
         Console.WriteLine("確定={0} 受注年度={1} 受注NO={2} 受注日付={3}", dlg.確定, dlg.受注年度, dlg.受注NO, dlg.受注日付)
+        dlg.Dispose()
     End Sub
 
 End Module
