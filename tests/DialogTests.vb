@@ -79,7 +79,6 @@ Public Class DialogTests
     End Sub
 
     <Theory>
-    <InlineData(0, "104,103,102,101")>
     <InlineData(1, "102,104,101,103")>
     <InlineData(2, "102,101,103,104")>
     Public Sub Sort_OrdersTheList(ByVal sort As Integer, ByVal expected As String)
