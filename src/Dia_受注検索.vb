@@ -102,7 +102,6 @@ Public Class Dia_受注検索
     Private Sub Set_List()
         dgv_一覧.Rows.Clear()                       'グリッドの行をクリア
 
-        Dim inti As Integer
         Dim preCnt As Double = 0
         Dim strSQL As String = String.Empty
         Dim dbCon As SqlConnection
@@ -175,7 +174,6 @@ Public Class Dia_受注検索
 
         '一覧設定
         Dim strSerchFile(5) As String   '   検索ファイル格納用配列
-        Dim flgRet As Boolean = False
         Try
             'データリーダー取得
             dbCon.Open()
