@@ -274,14 +274,12 @@ Public Class Dia_受注検索
     End Sub
 
     Private Sub Dia2200_受注検索_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
-        Dim isShift As Boolean = False
+        Dim isForward As Boolean = False
 
         Select Case e.KeyCode
             Case Keys.Enter
-                ' isShift is True when Shift is not held, which SelectNextControl takes as moving
-                ' forward.
-                isShift = (e.Modifiers <> Keys.Shift)   ' Enter または Shift + Enter の検出
-                Me.SelectNextControl(Me.ActiveControl, isShift, True, True, True)
+                isForward = (e.Modifiers <> Keys.Shift)   ' Enter または Shift + Enter の検出
+                Me.SelectNextControl(Me.ActiveControl, isForward, True, True, True)
             Case Keys.F1
                 btn_選択.PerformClick()
             Case Keys.F12
