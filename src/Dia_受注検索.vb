@@ -173,7 +173,7 @@ Public Class Dia_受注検索
         dbCom.Parameters.Add(paramKAI)
 
         '一覧設定
-        Dim strSerchFile(5) As String   '   検索ファイル格納用配列
+        Dim strSerchFile(enum列.e担当者) As String   '   検索ファイル格納用配列
         Try
             'データリーダー取得
             dbCon.Open()
@@ -322,14 +322,12 @@ Public Class Dia_受注検索
                 If 0 = dgv_一覧.RowCount Then Exit Sub
                 If dgv_一覧.CurrentCell.Selected Then
                     row = dgv_一覧.CurrentCell.RowIndex
-                    ' Column indexes 0, 2 and 1 must follow the enum列 order and the designer's
-                    ' column order.
-                    m_Local.int受注年度 = CType(dgv_一覧.Item(0, row).Value, Integer)
-                    m_Local.int受注NO = CType(dgv_一覧.Item(2, row).Value, Integer)
+                    m_Local.int受注年度 = CType(dgv_一覧.Item(enum列.e年度, row).Value, Integer)
+                    m_Local.int受注NO = CType(dgv_一覧.Item(enum列.e受注No, row).Value, Integer)
                     ' The date cell holds the "0000/00/00" string built in Set_List, which is
                     ' parsed back to a Date and then to a yyyyMMdd integer. Changing the display
                     ' format there breaks this conversion.
-                    m_Local.int受注日付 = CType(CType(dgv_一覧.Item(1, row).Value, Date).ToString("yyyyMMdd"), Integer)
+                    m_Local.int受注日付 = CType(CType(dgv_一覧.Item(enum列.e受注日付, row).Value, Date).ToString("yyyyMMdd"), Integer)
                     m_Local.bln確定 = True
                     Me.Close()
                 Else
