@@ -102,7 +102,7 @@ Public Class Dia_受注検索
     Private Sub Set_List()
         dgv_一覧.Rows.Clear()                       'グリッドの行をクリア
 
-        Dim preCnt As Double = 0
+        Dim dbl数値 As Double = 0
         Dim strSQL As String = String.Empty
         Dim dbCon As SqlConnection
         Dim dbCom As SqlCommand
@@ -122,7 +122,7 @@ Public Class Dia_受注検索
         ' Text that parses as a number, such as "123", matches the order number exactly. Any other
         ' text matches part of the name or the kana.
         If 0 < txt_条件.TextLength Then
-            If IsNumericEx(txt_条件.Text, preCnt) = False Then
+            If IsNumericEx(txt_条件.Text, dbl数値) = False Then
                 strSQL &= " AND (得意先名 LIKE @得意先名"
                 strSQL &= " OR 得意先KANA LIKE @得意先KANA)"
             Else
@@ -160,7 +160,7 @@ Public Class Dia_受注検索
         ' This must make the same numeric decision as the SQL text above, since both test the same
         ' text. For empty text TryParse fails, so the name and kana parameters are added although
         ' the query does not reference them.
-        If Not IsNumericEx(txt_条件.Text, preCnt) Then
+        If Not IsNumericEx(txt_条件.Text, dbl数値) Then
             ' A % or _ typed by the user acts as a LIKE wildcard.
             paramTnm = New SqlParameter("@得意先名", "%" & txt_条件.Text & "%")
             paramTKana = New SqlParameter("@得意先KANA", "%" & txt_条件.Text & "%")
@@ -202,7 +202,7 @@ Public Class Dia_受注検索
             '明示的に開放が必要なものはこの中で行う
             '   SqlParameter
             paramKAI = Nothing
-            If Not IsNumericEx(txt_条件.Text, preCnt) Then
+            If Not IsNumericEx(txt_条件.Text, dbl数値) Then
                 paramTnm = Nothing
                 paramTKana = Nothing
             Else
