@@ -1,7 +1,7 @@
 ' SqlServerStandIn: a stand-in for SQL Server, for running and testing the order search dialog where no SQL
 ' Server can be had. It listens on 127.0.0.1 at the port given first on its command line and speaks the part of
-' TDS (Microsoft's open specification [MS-TDS]) that SqlClient uses: PRELOGIN without encryption, LOGIN7, SQL
-' batches and sp_executesql. Each statement runs on an in-memory SQLite database, which the .sql files named
+' TDS (Microsoft's open specification [MS-TDS]) that SqlClient uses: PRELOGIN without encryption, LOGIN7 and
+' sp_executesql. Each statement runs on an in-memory SQLite database, which the .sql files named
 ' after the port fill at start, in order. ISNULL, a keyword in SQLite, is handed to it as IFNULL.
 Module SqlServerStandIn
 
@@ -46,13 +46,9 @@ Module SqlServerStandIn
                         w.Write(Collation)
                         w.Write(CByte(0))
                         Done(w, &HFD, 0, 0)
-                    Case &H1                                            'SQL batch
-                        r.BaseStream.Position = r.ReadInt32()
-                        Run(w, Text.Encoding.Unicode.GetString(r.ReadBytes(msg.Length)), New List(Of SqliteParameter), &HFD)
                     Case &H3                                            'RPC sp_executesql
                         r.BaseStream.Position = r.ReadInt32()
-                        Dim nameLength = r.ReadUInt16()
-                        r.ReadBytes(If(nameLength = &HFFFF, 2, nameLength * 2) + 2)
+                        r.ReadBytes(6)                                  'sp_executesql by its ProcID, option flags
                         Dim sql As String = Nothing
                         Dim ps As New List(Of SqliteParameter)
                         Dim k = 0
@@ -64,7 +60,7 @@ Module SqlServerStandIn
                             If k >= 2 Then ps.Add(New SqliteParameter(name, value))
                             k += 1
                         Loop
-                        Run(w, sql, ps, &HFE)
+                        Run(w, sql, ps)
                 End Select
                 Send(s, o.ToArray())
                 msg = ReadMessage(input, type)
@@ -74,7 +70,7 @@ Module SqlServerStandIn
 
     ' Runs a statement: COLMETADATA and a ROW each, or its row count, then DONE. When it fails, the rows
     ' written before stay and ERROR follows them.
-    Private Sub Run(ByVal w As BinaryWriter, ByVal sql As String, ByVal ps As List(Of SqliteParameter), ByVal doneToken As Byte)
+    Private Sub Run(ByVal w As BinaryWriter, ByVal sql As String, ByVal ps As List(Of SqliteParameter))
         Dim count As Long = 0
         Dim kept As Long = w.BaseStream.Length
         SyncLock Db
@@ -113,7 +109,7 @@ Module SqlServerStandIn
                         End If
                     End Using
                 End Using
-                Done(w, doneToken, &H10, count)
+                Done(w, &HFE, &H10, count)
             Catch ex As Exception
                 w.BaseStream.SetLength(kept)
                 Dim message = ex.Message
@@ -124,7 +120,7 @@ Module SqlServerStandIn
                 w.Write(CUShort(message.Length))
                 w.Write(Text.Encoding.Unicode.GetBytes(message))
                 w.Write(New Byte() {0, 0, 1, 0, 0, 0})                  'no server or procedure name, line 1
-                Done(w, doneToken, &H2, 0)
+                Done(w, &HFE, &H2, 0)
             End Try
         End SyncLock
     End Sub
